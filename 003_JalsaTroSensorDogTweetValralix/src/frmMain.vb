@@ -23,6 +23,12 @@ Public Class frmMain
     AddHandler lblMessage.MouseDown, AddressOf frmMain_MouseDown
   End Sub
 
+  Private Sub frmMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    If (e.Button And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
+      mousePoint = New Point(e.X, e.Y)
+    End If
+  End Sub
+
   Private Sub frmMain_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblMessage.MouseMove, Me.MouseMove
     If (e.Button And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
       ' Moves by the cursor's offset from mousePoint, so mousePoint must be in the same control's

@@ -1,5 +1,5 @@
 Public Class BeeeTop
-    Implements Core.ITempDriver
+    Implements ITempDriver
     Public Const DriverNameC As String = "Beee現在の状態"
     Public Const DescriptionC As String = "Beeeのトップページから情報を取得します。"
     Public Const VersionC As String = "1.0.0.0"
@@ -7,35 +7,35 @@ Public Class BeeeTop
     Public p_serial As System.IO.Ports.SerialPort
     Public p_config As Config
 
-    Public ReadOnly Property Description() As String Implements Core.ITempDriver.Description
+    Public ReadOnly Property Description() As String Implements ITempDriver.Description
         Get
             Return DescriptionC
         End Get
     End Property
-    Public ReadOnly Property DriverName() As String Implements Core.ITempDriver.DriverName
+    Public ReadOnly Property DriverName() As String Implements ITempDriver.DriverName
         Get
             Return DriverNameC
         End Get
     End Property
 
-    Public ReadOnly Property DefaultConfigFile() As String Implements Core.ITempDriver.DefaultConfigFile
+    Public ReadOnly Property DefaultConfigFile() As String Implements ITempDriver.DefaultConfigFile
         Get
             Return Config.DefaultXmlFileNameFullPath
         End Get
     End Property
 
-    Public ReadOnly Property Version() As String Implements Core.ITempDriver.Version
+    Public ReadOnly Property Version() As String Implements ITempDriver.Version
         Get
             Return VersionC
         End Get
     End Property
 
-    Public Sub EditConfig() Implements Core.ITempDriver.EditConfig
+    Public Sub EditConfig() Implements ITempDriver.EditConfig
         Dim configForm As New BeeeTopConfigForm
         configForm.Edit()
     End Sub
 
-    Public Sub EditConfig(ByVal file As String) Implements Core.ITempDriver.EditConfig
+    Public Sub EditConfig(ByVal file As String) Implements ITempDriver.EditConfig
         Dim configForm As New BeeeTopConfigForm
         configForm.Edit(file)
     End Sub
@@ -43,7 +43,7 @@ Public Class BeeeTop
     ''' <summary>
     ''' p_config must be set by Init first.
     ''' </summary>
-    Public Function GetTempData() As Core.TempData Implements Core.ITempDriver.GetTempData
+    Public Function GetTempData() As Core.TempData Implements ITempDriver.GetTempData
         Dim retData As New Core.TempData
         Try
 
@@ -84,14 +84,14 @@ Public Class BeeeTop
     ''' Defaults stay in use when the default file is missing; when it exists, the loaded object
     ''' replaces them whole.
     ''' </summary>
-    Public Sub Init() Implements Core.ITempDriver.Init
+    Public Sub Init() Implements ITempDriver.Init
         p_config = New Config
         If My.Computer.FileSystem.FileExists(Config.DefaultXmlFileNameFullPath) Then
             Init(Config.DefaultXmlFileNameFullPath)
         End If
     End Sub
 
-    Public Sub Init(ByVal xmlFile As String) Implements Core.ITempDriver.Init
+    Public Sub Init(ByVal xmlFile As String) Implements ITempDriver.Init
         p_config = CType(Core.ConfigBase.LoadConfig(GetType(Config), xmlFile), Config)
     End Sub
 

@@ -1,10 +1,10 @@
 Imports System.IO
 Imports System.IO.Ports
 Imports System.Threading
-Imports JalsaTro.TempDriver.Core.ITempDriver
+Imports JalsaTro.TempDriver
 
 Public Class Onshitukun
-    Implements Core.ITempDriver
+    Implements ITempDriver
 
     Public Const DriverNameC As String = "温湿くん"
     Public Const DescriptionC As String = "「温湿くん」からシリアル通信で温度/湿度を読み取ります。"
@@ -13,24 +13,24 @@ Public Class Onshitukun
     Public p_serial As SerialPort
     Public p_config As Config
 
-    Public ReadOnly Property Description() As String Implements Core.ITempDriver.Description
+    Public ReadOnly Property Description() As String Implements ITempDriver.Description
         Get
             Return DescriptionC
         End Get
     End Property
-    Public ReadOnly Property DriverName() As String Implements Core.ITempDriver.DriverName
+    Public ReadOnly Property DriverName() As String Implements ITempDriver.DriverName
         Get
             Return DriverNameC
         End Get
     End Property
 
-    Public ReadOnly Property DefaultConfigFile() As String Implements Core.ITempDriver.DefaultConfigFile
+    Public ReadOnly Property DefaultConfigFile() As String Implements ITempDriver.DefaultConfigFile
         Get
             Return Config.DefaultXmlFileNameFullPath
         End Get
     End Property
 
-    Public ReadOnly Property Version() As String Implements Core.ITempDriver.Version
+    Public ReadOnly Property Version() As String Implements ITempDriver.Version
         Get
             Return VersionC
         End Get
@@ -40,7 +40,7 @@ Public Class Onshitukun
     ''' Defaults are used when the default file is missing; either way the serial port is rebuilt
     ''' from the config.
     ''' </summary>
-    Public Sub Init() Implements Core.ITempDriver.Init
+    Public Sub Init() Implements ITempDriver.Init
         p_config = New Config
         If My.Computer.FileSystem.FileExists(Config.DefaultXmlFileNameFullPath) Then
             Init(Config.DefaultXmlFileNameFullPath)
@@ -48,7 +48,7 @@ Public Class Onshitukun
         initCommon()
     End Sub
 
-    Public Sub Init(ByVal xmlFile As String) Implements Core.ITempDriver.Init
+    Public Sub Init(ByVal xmlFile As String) Implements ITempDriver.Init
         p_config = CType(Core.ConfigBase.LoadConfig(GetType(Config), xmlFile), Config)
         initCommon()
     End Sub
@@ -72,7 +72,7 @@ Public Class Onshitukun
         End With
     End Sub
 
-    Public Function GetTempData() As Core.TempData Implements Core.ITempDriver.GetTempData
+    Public Function GetTempData() As Core.TempData Implements ITempDriver.GetTempData
         Try
             If Not p_serial.IsOpen Then
                 p_serial.Open()
@@ -126,12 +126,12 @@ Public Class Onshitukun
         End Try
     End Function
 
-    Public Sub EditConfig() Implements Core.ITempDriver.EditConfig
+    Public Sub EditConfig() Implements ITempDriver.EditConfig
         Dim configForm As New OnshitukunConfigForm
         configForm.Edit()
     End Sub
 
-    Public Sub EditConfig(ByVal file As String) Implements Core.ITempDriver.EditConfig
+    Public Sub EditConfig(ByVal file As String) Implements ITempDriver.EditConfig
         Dim configForm As New OnshitukunConfigForm
         configForm.Edit(file)
     End Sub

@@ -6,6 +6,7 @@ Public Class TextBoxEx
     Public Enum TextModeEnum
         Normal = 0
         Numeric = 1
+        [Integer] = 2
     End Enum
 
     Private Const MC_DefaultNumericFormat As String = "#,0"
@@ -67,7 +68,7 @@ Public Class TextBoxEx
         Set(ByVal Value As String)
 
             ' 数値を入れられる場合、値を整形する
-            If Me.m_enmTextBoxMode = TextModeEnum.Numeric Then
+            If Me.m_enmTextBoxMode <> TextModeEnum.Normal Then
                 MyBase.Text = Me.tranceNumericFormat(Value)
             Else
                 MyBase.Text = Value
@@ -85,7 +86,7 @@ Public Class TextBoxEx
     Private Sub TextboxEx_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
 
         Select Case Me.m_enmTextBoxMode
-            Case TextModeEnum.Numeric
+            Case TextModeEnum.Numeric, TextModeEnum.[Integer]
                 MyBase.Text = Replace(Me.Text, ",", "")
         End Select
 
@@ -95,14 +96,14 @@ Public Class TextBoxEx
     Private Sub TextboxEx_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
 
         Select Case Me.m_enmTextBoxMode
-            Case TextModeEnum.Numeric
+            Case TextModeEnum.Numeric, TextModeEnum.[Integer]
                 '押されたキーが、0～9でない場合は、イベントをキャンセルする
                 If e.KeyChar >= Chr(32) And e.KeyChar < Chr(45) _
                     Or e.KeyChar > Chr(57) Or e.KeyChar = Chr(47) Then
                     e.Handled = True
                 ElseIf e.KeyChar = Chr(46) Then
-                    '「.」が押されたときは、すでに入力されているかを調べる
-                    If InStr(Me.Text, Chr(46)) > 0 Then
+                    '「.」が押されたときは、すでに入力されているか、整数モードかを調べる
+                    If InStr(Me.Text, Chr(46)) > 0 Or Me.m_enmTextBoxMode = TextModeEnum.[Integer] Then
                         '入力されていた時は、イベントをキャンセルする
                         e.Handled = True
                     End If
@@ -115,7 +116,7 @@ Public Class TextBoxEx
     Private Sub TextboxEx_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
 
         Select Case Me.m_enmTextBoxMode
-            Case TextModeEnum.Numeric
+            Case TextModeEnum.Numeric, TextModeEnum.[Integer]
                 Me.Text = Me.tranceNumericFormat(Me.Text)
 
             Case TextModeEnum.Normal
