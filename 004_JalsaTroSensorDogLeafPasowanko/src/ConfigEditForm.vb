@@ -37,7 +37,7 @@ Public Class ConfigEditForm
             c.IntervalSec = txtInterval.Text
             c.TempDriverFullName = DirectCast(cboTempDriver.SelectedItem, TempDriver.Core.TempDriverInfo).FullName
             c.TwitterMessage = Me.txtTwitterMsg.Text
-            c.ThresholdId = cboThreshold.SelectedItem
+            c.Threshold = cboThreshold.SelectedItem
             c.OsiraseTimerMinute = CInt(txtOsiraseTimerMinute.Text)
             c.DisableTwitter = Me.chkTwitterDisable.Checked
 
