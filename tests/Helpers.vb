@@ -45,6 +45,24 @@ Public Module Helpers
         Find(Of Button)(parent, name).PerformClick()
     End Sub
 
+    Public ReadOnly RepoDir As String = Path.GetFullPath(Path.Combine(ProgramDir, "..", ".."))
+
+    ''' <summary>Starts a stand-in of stubs/ (it prints its port first) and hands back that process and port.</summary>
+    Public Function StartStub(script As String, ParamArray args As String()) As (Process As Process, Port As Integer)
+        Dim quoted = {Path.Combine(RepoDir, "stubs", script)}.Concat(args).Select(Function(a) """" & a & """")
+        Dim p = Process.Start(New ProcessStartInfo("python3", String.Join(" ", quoted)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Return (p, CInt(p.StandardOutput.ReadLine()))
+    End Function
+
+    ''' <summary>Waits (at most 30 s) until the file exists.</summary>
+    Public Function WaitForFile(file As String) As Boolean
+        Dim until = Now.AddSeconds(30)
+        Do Until IO.File.Exists(file) OrElse Now > until
+            Threading.Thread.Sleep(100)
+        Loop
+        Return IO.File.Exists(file)
+    End Function
+
     Public Sub DeleteFiles(ParamArray names As String())
         For Each n In names
             File.Delete(Path.Combine(ProgramDir, n))
