@@ -3,10 +3,13 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build JalsaTro.slnx -nologo -v q
+# native stand-ins beside the tested programs (see stubs/)
+gcc -shared -fPIC -o tests/bin/libusbmeter.so stubs/usbmeter.c
+gcc -shared -fPIC -o tests/bin/libserialshim.so stubs/serialshim.c -ldl
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 result=$(mktemp)
 set +e
-MONO_IOMAP=all xvfb-run -a mono "$runner" tests/bin/JalsaTro.Tests.dll -noshadow -xml "$result" "$@"
+xvfb-run -a env LD_PRELOAD="$PWD/tests/bin/libserialshim.so" mono "$runner" tests/bin/JalsaTro.Tests.dll -noshadow -xml "$result" "$@"
 code=$?
 set -e
 python3 - "$result" <<'PY'

@@ -19,12 +19,12 @@ Public Class SL_USBRH
 
     Public p_config As Config
 
-    Private Declare Function GetVers Lib "USBMeter.dll" Alias "_GetVers@4" (ByRef dev As String) As String
+    Private Declare Function GetVers Lib "USBMeter.dll" Alias "_GetVers@4" (ByVal dev As String) As String
     Private Declare Function FindUSB Lib "USBMeter.dll" Alias "_FindUSB@4" (ByRef index As Integer) As String
-    Private Declare Function GetTempHumid Lib "USBMeter.dll" Alias "_GetTempHumid@12" (ByRef dev As String, ByRef temp As Double, ByRef humid As Double) As Integer
-    Private Declare Function ControlIO Lib "USBMeter.dll" Alias "_ControlIO@12" (ByRef dev As String, ByVal port As Integer, ByVal val As Integer) As Integer
-    Private Declare Function SetHeater Lib "USBMeter.dll" Alias "_SetHeater@8" (ByRef dev As String, ByVal val As Integer) As Integer
-    Private Declare Function GetTempHumidTrue Lib "USBMeter.dll" Alias "_GetTempHumidTrue@12" (ByRef dev As String, ByRef temp As Double, ByRef humid As Double) As Integer
+    Private Declare Function GetTempHumid Lib "USBMeter.dll" Alias "_GetTempHumid@12" (ByVal dev As String, ByRef temp As Double, ByRef humid As Double) As Integer
+    Private Declare Function ControlIO Lib "USBMeter.dll" Alias "_ControlIO@12" (ByVal dev As String, ByVal port As Integer, ByVal val As Integer) As Integer
+    Private Declare Function SetHeater Lib "USBMeter.dll" Alias "_SetHeater@8" (ByVal dev As String, ByVal val As Integer) As Integer
+    Private Declare Function GetTempHumidTrue Lib "USBMeter.dll" Alias "_GetTempHumidTrue@12" (ByVal dev As String, ByRef temp As Double, ByRef humid As Double) As Integer
 
 
 #Region "ITempDriver メンバの実装"
