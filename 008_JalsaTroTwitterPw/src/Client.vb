@@ -25,7 +25,7 @@ Public Class Client
         Get
             ' Empty until GetOAuthToken has stored a request token.
             If oauth_token_request = "" Then Return ""
-            Return "https://twitter.com/oauth/authorize?oauth_token=" & oauth_token_request
+            Return Config.WebUrl & "oauth/authorize?oauth_token=" & oauth_token_request
         End Get
     End Property
 
@@ -81,7 +81,7 @@ Public Class Client
         'See Twitter Developers
         '<a href="https://dev.twitter.com/docs/auth/obtaining-access-tokens">Twitter Developers</a>
 
-        Dim request_url As String = "https://api.twitter.com/oauth/request_token"
+        Dim request_url As String = Config.ApiUrl & "oauth/request_token"
         ' A fresh nonce and timestamp are needed for every request, so they are never cached.
         Dim _nonceData As String = GetNonce()
         Dim _timestampData As String = GetUnixTime().ToString()
@@ -112,7 +112,7 @@ Public Class Client
     Public Sub GetAccessToken(ByVal pinData As String)
         '<a href="https://dev.twitter.com/docs/auth/obtaining-access-tokens">Twitter Developers</a>
 
-        Dim request_url As String = "https://api.twitter.com/oauth/access_token"
+        Dim request_url As String = Config.ApiUrl & "oauth/access_token"
         Dim _nonceData As String = GetNonce()
         Dim _timestampData As String = GetUnixTime().ToString()
 
@@ -144,7 +144,7 @@ Public Class Client
     End Sub
 
     Public Sub Update(ByVal statusData As String)
-        Dim request_url As String = "https://api.twitter.com/1.1/statuses/update.json"
+        Dim request_url As String = Config.ApiUrl & "1.1/statuses/update.json"
         Dim _nonceData As String = GetNonce()
         Dim _timestampData As String = GetUnixTime().ToString()
 
@@ -171,7 +171,7 @@ Public Class Client
 
     Public Function HomeTimeline(ByVal count As Integer) As TweetDefine()
 
-        Dim request_url As String = "https://api.twitter.com/1.1/statuses/home_timeline.json"
+        Dim request_url As String = Config.ApiUrl & "1.1/statuses/home_timeline.json"
         Dim _nonceData As String = GetNonce()
         Dim _timestampData As String = GetUnixTime().ToString()
 
@@ -195,7 +195,7 @@ Public Class Client
 
     Public Function UserTimeline(ByVal screennameData As String, ByVal count As Integer) As TweetDefine()
 
-        Dim request_url As String = "https://api.twitter.com/1.1/statuses/user_timeline.json"
+        Dim request_url As String = Config.ApiUrl & "1.1/statuses/user_timeline.json"
         Dim _nonceData As String = GetNonce()
         Dim _timestampData As String = GetUnixTime().ToString()
 

@@ -20,4 +20,9 @@ Public Class ConfigDefine
     Public UseProxy As Boolean = False
     Public ProxyServer As String = "localhost"
     Public ProxyPort As Integer = 8080
+    ''' <summary>
+    ''' The service's addresses: its API (oauth and 1.1 requests) and its web site (the authorize page).
+    ''' </summary>
+    Public ApiUrl As String = "https://api.twitter.com/"
+    Public WebUrl As String = "https://twitter.com/"
 End Class
