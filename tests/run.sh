@@ -6,6 +6,7 @@ dotnet build JalsaTro.slnx -nologo -v q
 # native stand-ins beside the tested programs (see stubs/)
 gcc -shared -fPIC -o tests/bin/libusbmeter.so stubs/usbmeter.c
 gcc -shared -fPIC -o tests/bin/libserialshim.so stubs/serialshim.c -ldl
+gcc -shared -fPIC -o tests/bin/libuser32.so stubs/user32.c
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 result=$(mktemp)
 set +e
