@@ -20,10 +20,9 @@ Public Class DriverTests
     End Sub
 
     Private Function Start(script As String, ParamArray args As String()) As String
-        Dim psi As New ProcessStartInfo("python3", String.Join(" ", {Path.Combine(RepoDir, "stubs", script)}.Concat(args))) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Dim p = Process.Start(psi)
-        stubs.Add(p)
-        Return p.StandardOutput.ReadLine()
+        Dim started = StartStub(script, args)
+        stubs.Add(started.Process)
+        Return started.Output
     End Function
 
     ''' <summary>Types into the driver's own settings form and presses OK.</summary>

@@ -47,11 +47,11 @@ Public Module Helpers
 
     Public ReadOnly RepoDir As String = Path.GetFullPath(Path.Combine(ProgramDir, "..", ".."))
 
-    ''' <summary>Starts a stand-in of stubs/ (it prints its port first) and hands back that process and port.</summary>
-    Public Function StartStub(script As String, ParamArray args As String()) As (Process As Process, Port As Integer)
+    ''' <summary>Starts a stand-in of stubs/ and hands back that process and the first line it prints (its port or device).</summary>
+    Public Function StartStub(script As String, ParamArray args As String()) As (Process As Process, Output As String)
         Dim quoted = {Path.Combine(RepoDir, "stubs", script)}.Concat(args).Select(Function(a) """" & a & """")
         Dim p = Process.Start(New ProcessStartInfo("python3", String.Join(" ", quoted)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Return (p, CInt(p.StandardOutput.ReadLine()))
+        Return (p, p.StandardOutput.ReadLine())
     End Function
 
     ''' <summary>Waits (at most 30 s) until the file exists.</summary>

@@ -15,7 +15,7 @@ Public Class StartMenuTests
         File.WriteAllText(versionFile, "1.0.0" & vbCrLf & "2026/12/15" & vbCrLf)
         Dim started = StartStub("site.py", site)
         server = started.Process
-        WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", started.Port)
+        WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", CInt(started.Output))
         DeleteFiles("copyright.txt")
     End Sub
 

@@ -20,7 +20,7 @@ Public Class TwitterTests
                                 "--consumer", "YOUR_TWITTER_CONSUMER_KEY:YOUR_TWITTER_CONSUMER_SECRET:パソわんこ設定",
                                 "--consumer", "OTHER_KEY:OTHER_SECRET:OtherApp", "--user", "wanko:わんこ:12345", "--store", store)
         service = started.Process
-        port = started.Port
+        port = CInt(started.Output)
         Dim c As New Client("", "")
         c.Config.ApiUrl = "http://127.0.0.1:" & port & "/"
         c.Config.WebUrl = c.Config.ApiUrl
