@@ -6,17 +6,22 @@ Public Class DriverTests
     Implements IDisposable
 
     Private ReadOnly stubs As New List(Of Process)
-    Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "drv-" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly folder As String = NewTempFolder()
 
     Public Sub New()
-        Dispose()
+        DeleteSettings()
+    End Sub
+
+    Private Sub DeleteSettings()
+        DeleteFiles("TextLine.xml", "BeeeTop.xml", "Onshitukun.xml", "SL_USBRH.xml", "LeafPasowanko.xml")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each p In stubs.Where(Function(s) Not s.HasExited)
             p.Kill()
         Next
-        DeleteFiles("TextLine.xml", "BeeeTop.xml", "Onshitukun.xml", "SL_USBRH.xml", "LeafPasowanko.xml")
+        DeleteSettings()
+        Directory.Delete(folder, True)
     End Sub
 
     Private Function Start(script As String, ParamArray args As String()) As String

@@ -63,6 +63,11 @@ Public Module Helpers
         Return IO.File.Exists(file)
     End Function
 
+    ''' <summary>A new empty folder under the system's temporary folder.</summary>
+    Public Function NewTempFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "jalsatro-" & Guid.NewGuid().ToString("N"))).FullName
+    End Function
+
     Public Sub DeleteFiles(ParamArray names As String())
         For Each n In names
             File.Delete(Path.Combine(ProgramDir, n))

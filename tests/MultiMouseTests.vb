@@ -8,7 +8,7 @@ Public Class MultiMouseTests
 
     Private Const A As String = "HID#VID_046D&PID_C52B#A"
     Private Const B As String = "HID#VID_1234&PID_0002#B"
-    Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "mice-" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly folder As String = NewTempFolder()
 
     Public Sub New()
         Environment.SetEnvironmentVariable("MULTIMOUSE_DIR", folder)

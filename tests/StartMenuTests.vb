@@ -5,7 +5,7 @@ Imports JalsaTro.SensorDog.RaldeZo
 Public Class StartMenuTests
     Implements IDisposable
 
-    Private ReadOnly site As String = Path.Combine(Path.GetTempPath(), "site-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly site As String = NewTempFolder()
     Private ReadOnly server As Process
     Private ReadOnly versionFile As String = Path.Combine(ProgramDir, "Version")
 

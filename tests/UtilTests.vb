@@ -6,7 +6,7 @@ Imports Flag = JalsaTro.BaseUtil.FileModify.FileInfoEx.ModifyFlag
 Public Class UtilTests
     Implements IDisposable
 
-    Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "util-" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly folder As String = NewTempFolder()
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(folder, True)
