@@ -69,11 +69,21 @@ Public Class DriverTests
     End Sub
 
     <Fact>
-    Public Sub BeeeTopReadsTheLineOfItsSensor()
+    Public Sub BeeeTopReadsTheLineOfItsSensorAnewAtEveryRead()
         Dim port = Start("beee.py", "0", "18.0/60.0", "25.3/45.2")
         Configure(New BeeeTop, ("txtBeeeUrl", "http://127.0.0.1:" & port & "/"), ("txtSensorNum", "2"))
-        Dim d = Read(New BeeeTop)
-        Assert.Equal({25.3, 45.2}, {d.Temp, d.Hum})
+        Dim driver As New BeeeTop
+        driver.Init()
+        ' more reads than the two connections that the runtime keeps to one host
+        For i = 1 To 4
+            Dim d = driver.GetTempData()
+            Assert.Equal({25.3, 45.2}, {d.Temp, d.Hum})
+        Next
+        stubs(0).Kill()
+        stubs(0).WaitForExit()
+        Start("beee.py", port, "20.0/50.0", "31.5/70.0")
+        Dim changed = driver.GetTempData()
+        Assert.Equal({31.5, 70.0}, {changed.Temp, changed.Hum})
     End Sub
 
     <Fact>

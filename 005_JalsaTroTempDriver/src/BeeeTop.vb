@@ -57,6 +57,7 @@ Public Class BeeeTop
             Dim st As New System.IO.StreamReader(webres.GetResponseStream)
 
             Dim src As String = st.ReadToEnd
+            webres.Close()
 
             ' 正規表現パターンをコンパイルする
             Dim regex As New System.Text.RegularExpressions.Regex("温湿度センサ" & p_config.BeeeSensorNumber & " \> 温度：(?<temp>.*)\[℃\] 湿度：(?<hum>.*)\[\%\] 露点温度：(?<dew>.*)\[℃\]", _
