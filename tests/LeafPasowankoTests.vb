@@ -46,6 +46,14 @@ Public Class LeafPasowankoTests
             Assert.Equal({"25.5", "40"}, File.ReadAllLines(Path.Combine(ProgramDir, "temp.txt")))
             Assert.Equal("25.5", Find(Of Label)(frm, "lblTemp").Text)
             Assert.Equal("40.0", Find(Of Label)(frm, "lblHum").Text)
+            Assert.True(frm.Enabled)
+            Dim again = False
+            WhenShown(Of frmInput)(Sub(f)
+                                       again = True
+                                       f.Close()
+                                   End Sub)
+            Click(frm, "btnInput")
+            Assert.True(again)
         End Using
     End Sub
 

@@ -30,8 +30,8 @@ Public Class frmInput
             sw.WriteLine(txtHum.Text)
         End Using
 
-        ' Disposing closes the dialog only after the file has been written and closed.
-        Me.Dispose()
+        ' Closes the dialog only after the file has been written and closed.
+        Me.Close()
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
