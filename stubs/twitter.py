@@ -5,8 +5,7 @@ Start: python3 stubs/twitter.py PORT --consumer KEY:SECRET:APP [--consumer ...] 
 [--store FILE] (PORT 0 takes a free one; it prints the port). With --store, the posts are kept in
 FILE (a JSON list, read at start and written after each post). Every request's HMAC-SHA1 signature is checked with
 the consumer's secret and the secret of the token it carries (401 when it fails or the token is
-unknown). As the real service did, oauth/access_token also takes a signature made without the
-request token's secret: the PIN proves that request. It answers requests made to it directly or
+unknown); oauth/access_token, with the request token's secret. It answers requests made to it directly or
 through it as a proxy (the whole URL as the path). It prints each authorize page's address. Its JSON escapes non-ASCII as \\uXXXX.
 """
 import argparse
@@ -105,7 +104,7 @@ class Handler(http.server.BaseHTTPRequestHandler):
         if path.endswith("/oauth/access_token"):
             def request_secret(token):
                 entry = service.request_tokens.get(token)
-                return [entry[0], ""] if entry else []
+                return [entry[0]] if entry else []
             ok = self.authorized(base_url, params, request_secret)
             if ok is None or service.request_tokens[ok[0]["oauth_token"]][1] != q.get("oauth_verifier"):
                 return self.reply(401, "bad signature or PIN", "text/plain")

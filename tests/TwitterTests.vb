@@ -83,6 +83,16 @@ Public Class TwitterTests
     End Sub
 
     <Fact>
+    Public Sub AuthorizingAgainSavesTheNewToken()
+        Authorize()
+        Dim first = New Client("", "").Config.oauth_token
+        Authorize()
+        Dim saved = New Client("", "").Config.oauth_token
+        Assert.StartsWith("12345-", saved)
+        Assert.NotEqual(first, saved)
+    End Sub
+
+    <Fact>
     Public Sub ARequestWithABadSignatureIsRefused()
         Authorize()
         Dim ex = Assert.Throws(Of WebException)(Function() New Client("YOUR_CONSUMER_KEY", "NOT_ITS_SECRET").UserTimeline("wanko", 1))

@@ -121,7 +121,7 @@ Public Class Client
         ' The verifier is sent in the query string too. The signed value and the sent value must
         ' be the same.
         _signatureParam.Add("oauth_verifier", pinData)
-        Dim _signatureData As String = createSignatureData("GET", request_url, _signatureParam)
+        Dim _signatureData As String = createSignatureData("GET", request_url, _signatureParam, New ConfigDefine() With {.oauth_token_secret = oauth_token_secret_request})
 
         Dim _headerParam As Dictionary(Of String, String) = createHeaderParam(_signatureData, _nonceData, _timestampData)
         _headerParam.Item("oauth_token") = oauth_token_request
