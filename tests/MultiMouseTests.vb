@@ -115,9 +115,9 @@ Public Class MultiMouseTests
                 Move(A, 1, 1, 0, Function() Rows(f).Count = 1)
                 Dim row = Rows(f)(0)
                 Click(row, "btnNameChange")
-                Find(Of TextBox)(row, "txtDeviceName").Text = "left hand"
-                Dim enter As New KeyPressEventArgs(ChrW(Keys.Enter))
                 Dim box = Find(Of TextBox)(row, "txtDeviceName")
+                box.Text = "left hand"
+                Dim enter As New KeyPressEventArgs(ChrW(Keys.Enter))
                 box.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {enter})
                 Find(Of CheckBox)(row, "chkUse").Checked = True
                 Click(f, "Button1")

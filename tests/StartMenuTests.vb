@@ -12,7 +12,7 @@ Public Class StartMenuTests
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(site, "html", "pasowanko", "update"))
         File.WriteAllText(Path.Combine(site, "html", "pasowanko", "update", "copyright.txt"), "(C) JalsaTro")
-        File.WriteAllText(versionFile, "1.0.0" & vbCrLf & "2026/12/15" & vbCrLf)
+        WriteLocalVersion()
         Dim started = StartStub("site.py", site)
         server = started.Process
         WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", CInt(started.Output))
@@ -23,8 +23,13 @@ Public Class StartMenuTests
         If Not server.HasExited Then server.Kill()
         WebRequest.DefaultWebProxy = New WebProxy()
         Directory.Delete(site, True)
-        File.WriteAllText(versionFile, "1.0.0" & vbCrLf & "2026/12/15" & vbCrLf)
+        WriteLocalVersion()
         DeleteFiles("copyright.txt")
+    End Sub
+
+    ''' <summary>The Version file as the build ships it.</summary>
+    Private Sub WriteLocalVersion()
+        File.WriteAllText(versionFile, "1.0.0" & vbCrLf & "2026/12/15" & vbCrLf)
     End Sub
 
     Private Sub SiteVersion(version As String, day As String)
