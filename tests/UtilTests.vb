@@ -55,6 +55,7 @@ Public Class UtilTests
         Assert.True(IniText.bReadIniText(ini, "main", "on"))
         Assert.False(IniText.bReadIniText(ini, "main", "ratio", True))
         Assert.True(IniText.bReadIniText(ini, "main", "missing", True))
+        Assert.Equal(" 30", IniText.sReadIniText("[mainx]" & vbCrLf & "interval=7" & vbCrLf & ini, "main", "interval"))
     End Sub
 
     <Fact>

@@ -98,7 +98,7 @@ Public Class IniText
 
         ' Section名を検索する
         For i = 0 To strTextSplit.Length - 1
-            If System.Text.RegularExpressions.Regex.IsMatch(strTextSplit(i), "^\s*\[" & strSection & "\]*", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If System.Text.RegularExpressions.Regex.IsMatch(strTextSplit(i), "^\s*\[" & strSection & "\]", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 intSectionLineStart = i
                 Exit For
             End If
