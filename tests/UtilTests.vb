@@ -129,11 +129,27 @@ Public Class UtilTests
             Assert.Equal(2, b.Clicks)
             b.PerformClick()
             Assert.Equal(3, b.Clicks)
+            Dim changed = 0
+            AddHandler b.EnabledChanged, Sub() changed += 1
             b.Enabled = False
+            Assert.Equal(1, changed)
             b.PerformClick()
             b.Key(False, Keys.Space)
             b.Mouse(False, 6, 6)
             Assert.Equal(3, b.Clicks)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImageButtonClosesItsDialogWithItsDialogResult()
+        Using dlg As New Form, b As New TestButton With {.DialogResult = DialogResult.Yes}
+            dlg.Controls.Add(b)
+            dlg.AcceptButton = b
+            WhenShown(Function(f) f Is dlg, Sub(f)
+                                                f.AcceptButton.PerformClick()
+                                                If f.DialogResult = DialogResult.None Then f.Close()
+                                            End Sub)
+            Assert.Equal(DialogResult.Yes, dlg.ShowDialog())
         End Using
     End Sub
 

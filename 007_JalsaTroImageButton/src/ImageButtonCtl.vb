@@ -165,6 +165,9 @@ Option Explicit On
 
         ' A disabled button raises no Click.
         If Me.Enabled = False Then Return
+        ' As with a standard button, the parent form takes the button's DialogResult; a modal form
+        ' closes with it.
+        If Me.FindForm() IsNot Nothing Then Me.FindForm().DialogResult = Me.DialogResult
         'クリックイベントを発生させる
         RaiseEvent Click()
 
@@ -177,6 +180,7 @@ Option Explicit On
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         Me.DrowButtonMode(e.Graphics)
+        MyBase.OnPaint(e)
     End Sub
 
     ''' <summary>
@@ -192,6 +196,7 @@ Option Explicit On
             m_currentMode = ButtonMode.Normal
         End If
         Me.Refresh()
+        MyBase.OnEnabledChanged(e)
     End Sub
 
 #Region "ボタンの表示処理"
@@ -215,6 +220,7 @@ Option Explicit On
                     Dim attr As System.Drawing.Imaging.ImageAttributes = createColorAttributes(0.3F, 0.4F, 0.4F)
                     Dim bounds As New System.Drawing.Rectangle(0, 0, NormalImage.Width, NormalImage.Height)
                     g.DrawImage(NormalImage, bounds, 0, 0, NormalImage.Width, NormalImage.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                    attr.Dispose()
                 Else
                     DrowButton(g, PressedImage)
                 End If
@@ -225,6 +231,7 @@ Option Explicit On
                     Dim attr As System.Drawing.Imaging.ImageAttributes = createColorAttributes(0.35F, 0.4F, 0.5F)
                     Dim bounds As New System.Drawing.Rectangle(0, 0, NormalImage.Width, NormalImage.Height)
                     g.DrawImage(NormalImage, bounds, 0, 0, NormalImage.Width, NormalImage.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                    attr.Dispose()
                 Else
                     DrowButton(g, HoverImage)
                 End If
@@ -236,6 +243,7 @@ Option Explicit On
                     Dim attr As System.Drawing.Imaging.ImageAttributes = createColorAttributes(0.25F, 0.25F, 0.25F)
                     Dim bounds As New System.Drawing.Rectangle(0, 0, NormalImage.Width, NormalImage.Height)
                     g.DrawImage(NormalImage, bounds, 0, 0, NormalImage.Width, NormalImage.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                    attr.Dispose()
                 Else
                     DrowButton(g, DisabledImage)
                 End If
@@ -339,11 +347,10 @@ Option Explicit On
         'Clickはキーボードの入力解除時にする
         'キーが離されてかつSpaceキーの場合にClickイベントを発生させる
         If Me.Enabled AndAlso e.KeyData = Keys.Space Then
-            ' The click is raised directly here, not through PerformClick, after the state returns
-            ' to Hover.
+            ' The click goes through PerformClick, after the state returns to Hover.
             Me.SetDrowButtonMode(ButtonMode.Hover)
             'クリックイベントを発生させる
-            RaiseEvent Click()
+            Me.PerformClick()
         Else
             MyBase.OnKeyUp(e)
         End If
@@ -389,7 +396,14 @@ Option Explicit On
     ''' ボタン上でマウスが離された時の処理
     ''' </summary>
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
-        If Me.IsEnableArea(e.X, e.Y) = False Then Return
+        If Me.IsEnableArea(e.X, e.Y) = False Then
+            ' A release on a transparent pixel does not click, but it ends a press.
+            If m_currentMode = ButtonMode.Pressed Then
+                Me.Capture = False
+                Me.SetDrowButtonMode(ButtonMode.Normal)
+            End If
+            Return
+        End If
 
         If (e.Button And MouseButtons.Left) <> MouseButtons.None Then
             'マウスのキャプチャを解除
