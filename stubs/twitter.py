@@ -6,7 +6,8 @@ Start: python3 stubs/twitter.py PORT --consumer KEY:SECRET:APP [--consumer ...] 
 FILE (a JSON list, read at start and written after each post). Every request's HMAC-SHA1 signature is checked with
 the consumer's secret and the secret of the token it carries (401 when it fails or the token is
 unknown); oauth/access_token, with the request token's secret. It answers requests made to it directly or
-through it as a proxy (the whole URL as the path). It prints each authorize page's address. Its JSON escapes non-ASCII as \\uXXXX.
+through it as a proxy (the whole URL as the path). It prints each authorize page's address. Its JSON is UTF-8,
+non-ASCII text unescaped, as the service's is.
 """
 import argparse
 import base64
@@ -44,8 +45,8 @@ class Service:
 
 
 class Handler(http.server.BaseHTTPRequestHandler):
-    def reply(self, code, body, kind="application/json"):
-        data = body.encode("ascii") if isinstance(body, str) else body
+    def reply(self, code, body, kind="application/json; charset=utf-8"):
+        data = body.encode("utf-8") if isinstance(body, str) else body
         self.send_response(code)
         self.send_header("Content-Type", kind)
         self.send_header("Content-Length", str(len(data)))
@@ -129,13 +130,13 @@ class Handler(http.server.BaseHTTPRequestHandler):
                 if service.store:
                     with open(service.store, "w", encoding="utf-8") as f:
                         json.dump(service.posts, f)
-            return self.reply(200, json.dumps(post))
+            return self.reply(200, json.dumps(post, ensure_ascii=False))
         count = int(q.get("count", "20"))
         if path.endswith("/1.1/statuses/home_timeline.json"):
-            return self.reply(200, json.dumps(service.posts[::-1][:count]))
+            return self.reply(200, json.dumps(service.posts[::-1][:count], ensure_ascii=False))
         if path.endswith("/1.1/statuses/user_timeline.json"):
             mine = [p for p in service.posts if p["user"]["screen_name"] == q.get("screen_name")]
-            return self.reply(200, json.dumps(mine[::-1][:count]))
+            return self.reply(200, json.dumps(mine[::-1][:count], ensure_ascii=False))
         return self.reply(404, json.dumps({"errors": [{"code": 34, "message": "Sorry, that page does not exist"}]}))
 
     def do_GET(self):

@@ -152,6 +152,15 @@ Public Class TwitterTests
         Call New Client("YOUR_CONSUMER_KEY", "YOUR_CONSUMER_SECRET").Update("暑いわん")
         Call New Client("OTHER_KEY", "OTHER_SECRET").Update("newer, from another application")
         Assert.Equal("0分前　わんこさんのパソわんこが吠えました！" & Environment.NewLine & "暑いわん", Banner())
+        Using frm As New JalsaTro.SensorDog.TweetValralix.frmMain
+            frm.Show()
+            service.Kill()
+            service.WaitForExit()
+            For Each tick In {"m_statusRefreshTimer_Tick", "m_messageRefreshTimer_Tick"}
+                frm.GetType().GetMethod(tick, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {Nothing, EventArgs.Empty})
+            Next
+            Assert.EndsWith("暑いわん", Find(Of Label)(frm, "lblMessage").Text)
+        End Using
     End Sub
 
     <Fact>

@@ -62,7 +62,11 @@ Public Class frmMain
   End Sub
 
   Private Sub m_statusRefreshTimer_Tick(sender As System.Object, e As System.EventArgs) Handles m_statusRefreshTimer.Tick
-    statusRefresh()
+    Try
+      statusRefresh()
+    Catch ex As Exception
+      ' A failed refresh keeps the last post; the next tick tries again.
+    End Try
   End Sub
 
   Private Sub statusRefresh()

@@ -188,7 +188,7 @@ Public Class Client
         nvc.Add("count", count.ToString())
 
         Dim wc = createWebClient(_authHead)
-        Dim retText As String = Encoding.ASCII.GetString(wc.DownloadData(request_url & "?" & CreateQueryString(nvc)))
+        Dim retText As String = Encoding.UTF8.GetString(wc.DownloadData(request_url & "?" & CreateQueryString(nvc)))
         Dim retTweet = JsonStrToArray(retText)
         Return retTweet
     End Function
@@ -212,7 +212,7 @@ Public Class Client
         nvc.Add("count", count.ToString())
 
         Dim wc = createWebClient(_authHead)
-        Dim retText As String = Encoding.ASCII.GetString(wc.DownloadData(request_url & "?" & CreateQueryString(nvc)))
+        Dim retText As String = Encoding.UTF8.GetString(wc.DownloadData(request_url & "?" & CreateQueryString(nvc)))
         Dim retTweet = JsonStrToArray(retText)
         Return retTweet
     End Function
