@@ -66,6 +66,9 @@ Public Class DriverTests
         File.WriteAllLines(data, {"22.5", "48"})
         Dim d = Read(New TextLine)
         Assert.Equal({22.5, 48.0}, {d.Temp, d.Hum})
+        Configure(New TextLine, ("txtFile", ""))
+        Dim cleared = Read(New TextLine)
+        Assert.Equal({0.0, 0.0}, {cleared.Temp, cleared.Hum})
     End Sub
 
     <Fact>

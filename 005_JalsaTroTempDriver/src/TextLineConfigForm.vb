@@ -46,10 +46,10 @@ Public Class TextLineConfigForm
     End Sub
     Private Sub getGUI(ByRef conf As TextLine.Config)
         ' Splits the typed path: "C:\Data\t.txt" gives FileName "t.txt" and FilePath "C:\Data". A
-        ' bare "t.txt" gives FilePath "", read as the program directory. An empty box makes
-        ' GetDirectoryName throw ArgumentException.
+        ' bare "t.txt" gives FilePath "", read as the program directory. An empty box saves both
+        ' empty.
         Dim fn As String = System.IO.Path.GetFileName(txtFile.Text)
-        Dim fp As String = System.IO.Path.GetDirectoryName(txtFile.Text)
+        Dim fp As String = If(txtFile.Text = "", "", System.IO.Path.GetDirectoryName(txtFile.Text))
         conf.FileName = fn
         conf.FilePath = fp
     End Sub
