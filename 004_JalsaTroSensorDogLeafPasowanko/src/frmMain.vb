@@ -137,7 +137,12 @@ Public Class frmMain
 
             imgPath = File.GetDirectoryWithSeparatpr(imgPath)
             imgPath &= "leaf_pasowanko_level" & level.ToString & ".gif"
-            picValralix.Image = Bitmap.FromFile(imgPath).Clone
+            ' The file is closed and the replaced picture released at once.
+            Dim oldImage As Image = picValralix.Image
+            Using img As Image = Bitmap.FromFile(imgPath)
+                picValralix.Image = img.Clone
+            End Using
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Catch ex As Exception
             ' Any failure in reading, posting or loading the image skips the remaining steps, so
             ' the labels and picture may keep older values.

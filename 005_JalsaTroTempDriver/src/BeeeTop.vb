@@ -31,13 +31,15 @@ Public Class BeeeTop
     End Property
 
     Public Sub EditConfig() Implements ITempDriver.EditConfig
-        Dim configForm As New BeeeTopConfigForm
-        configForm.Edit()
+        Using configForm As New BeeeTopConfigForm
+            configForm.Edit()
+        End Using
     End Sub
 
     Public Sub EditConfig(ByVal file As String) Implements ITempDriver.EditConfig
-        Dim configForm As New BeeeTopConfigForm
-        configForm.Edit(file)
+        Using configForm As New BeeeTopConfigForm
+            configForm.Edit(file)
+        End Using
     End Sub
 
     ''' <summary>

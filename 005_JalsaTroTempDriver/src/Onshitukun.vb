@@ -127,13 +127,15 @@ Public Class Onshitukun
     End Function
 
     Public Sub EditConfig() Implements ITempDriver.EditConfig
-        Dim configForm As New OnshitukunConfigForm
-        configForm.Edit()
+        Using configForm As New OnshitukunConfigForm
+            configForm.Edit()
+        End Using
     End Sub
 
     Public Sub EditConfig(ByVal file As String) Implements ITempDriver.EditConfig
-        Dim configForm As New OnshitukunConfigForm
-        configForm.Edit(file)
+        Using configForm As New OnshitukunConfigForm
+            configForm.Edit(file)
+        End Using
     End Sub
 
     Public Class Config

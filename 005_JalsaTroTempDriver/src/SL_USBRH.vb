@@ -112,13 +112,15 @@ Public Class SL_USBRH
     End Function
 
     Public Sub EditConfig() Implements ITempDriver.EditConfig
-        Dim f As New SL_USBRHConfigForm()
-        f.Edit()
+        Using f As New SL_USBRHConfigForm()
+            f.Edit()
+        End Using
     End Sub
 
     Public Sub EditConfig(ByVal file As String) Implements ITempDriver.EditConfig
-        Dim f As New SL_USBRHConfigForm()
-        f.Edit(file)
+        Using f As New SL_USBRHConfigForm()
+            f.Edit(file)
+        End Using
     End Sub
 
 #End Region

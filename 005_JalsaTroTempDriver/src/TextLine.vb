@@ -125,13 +125,15 @@ Public Class TextLine
     End Function
 
     Public Sub EditConfig() Implements ITempDriver.EditConfig
-        Dim f As New TextLineConfigForm()
-        f.Edit()
+        Using f As New TextLineConfigForm()
+            f.Edit()
+        End Using
     End Sub
 
     Public Sub EditConfig(ByVal file As String) Implements ITempDriver.EditConfig
-        Dim f As New TextLineConfigForm()
-        f.Edit(file)
+        Using f As New TextLineConfigForm()
+            f.Edit(file)
+        End Using
     End Sub
 
 #End Region

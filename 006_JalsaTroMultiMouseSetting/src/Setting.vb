@@ -89,6 +89,11 @@ Public Class Setting
 
 		Loop
 
+		frm010.Dispose()
+		frm020.Dispose()
+		frm030.Dispose()
+		frm040.Dispose()
+
 		Return retValue
 
 	End Function
