@@ -81,9 +81,9 @@ Public Class Onshitukun
                 Thread.Sleep(p_config.SerialOpenWait)
             End If
             Dim retData As Core.TempData = New Core.TempData
-            Dim readslqarray As Byte() = New Byte() {&H7F}
+            Dim readRequestArray As Byte() = New Byte() {&H7F}
 
-            p_serial.Write(readslqarray, 0, 1)
+            p_serial.Write(readRequestArray, 0, 1)
             Dim ms As MemoryStream = New MemoryStream
             Dim ar As Byte()
             ' Reads up to 256 bytes at a time until the last byte so far is 0 or Read returns 0; a

@@ -284,7 +284,7 @@ Public Class Client
 
     Private Function createSignatureData(ByVal httpMethod As String, ByVal url As String, ByVal param As SortedDictionary(Of String, String), ByVal conf As ConfigDefine) As String
         'データ:HTTPメソッド + & + エンコードしたURL + & + エンコードしたパラメータの各々をエンコードしたものをキー順に結合
-        Dim __sidDat As String = ParameterEncoding(httpMethod) & "&" & ParameterEncoding(url) & "&"
+        Dim __signatureBase As String = ParameterEncoding(httpMethod) & "&" & ParameterEncoding(url) & "&"
         Dim _params As New List(Of String)
 
         For Each key As String In param.Keys
@@ -294,11 +294,11 @@ Public Class Client
         Next
         ' The joined string is encoded again, so "&" becomes %26 and a space, already %20, becomes
         ' %2520.
-        __sidDat &= ParameterEncoding(Join(_params.ToArray(), "&"))
+        __signatureBase &= ParameterEncoding(Join(_params.ToArray(), "&"))
 
         'キー:エンコードしたコンシューマーシークレット + & + AuthトークンシークレットをASCIIコード
         Dim __hmac As New HMACSHA1(Encoding.ASCII.GetBytes(ParameterEncoding(CKS) & "&" & ParameterEncoding(conf.oauth_token_secret & "")))
-        Dim __bSignatureData As Byte() = __hmac.ComputeHash(Encoding.ASCII.GetBytes(__sidDat))
+        Dim __bSignatureData As Byte() = __hmac.ComputeHash(Encoding.ASCII.GetBytes(__signatureBase))
 
         ' A SHA-1 digest is 20 bytes, which gives a 28-character Base64 string.
         Return Convert.ToBase64String(__bSignatureData)

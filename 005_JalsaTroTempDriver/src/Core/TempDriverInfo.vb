@@ -49,14 +49,14 @@ Public Class TempDriverInfo
     ''' Lists every public, non-abstract class in this assembly that implements ITempDriver.
     ''' </summary>
     Public Shared Function GetTempDriverInfo() As TempDriverInfo()
-        Dim tempDriveInfterfeceName As String = GetType(ITempDriver).FullName
+        Dim tempDriverInterfaceName As String = GetType(ITempDriver).FullName
         Dim li As List(Of TempDriverInfo) = New List(Of TempDriverInfo)
 
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         For Each tp As Type In asm.GetTypes
             If tp.IsClass AndAlso tp.IsPublic AndAlso
                 tp.IsAbstract = False AndAlso
-                tp.GetInterface(tempDriveInfterfeceName) IsNot Nothing Then
+                tp.GetInterface(tempDriverInterfaceName) IsNot Nothing Then
                 li.Add(New TempDriverInfo(tp, asm))
             End If
         Next
