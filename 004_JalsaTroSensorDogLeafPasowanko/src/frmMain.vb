@@ -26,7 +26,7 @@ Public Class frmMain
         TempDrv.Init()
         ' Reads once at startup so values appear before the first tick.
         refreshTemp()
-        If TempDrv.DriverName = "テキスト読み取り" Then
+        If TempDrv.DriverName = TextLine.DriverNameC Then
             btnInput.Visible = True
         Else
             btnInput.Visible = False

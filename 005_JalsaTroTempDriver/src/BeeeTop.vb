@@ -100,7 +100,7 @@ Public Class BeeeTop
 
     Public Class Config
         Inherits Core.ConfigBase
-        Public Const DriverName As String = "Beee現在の状態"
+        Public Const DriverName As String = BeeeTop.DriverNameC
         Public Const DefaultXmlFileName As String = "BeeeTop.xml"
         Public BeeeURL As String = "http://192.168.0.14/"
         Public BeeeSensorNumber As Integer = 1

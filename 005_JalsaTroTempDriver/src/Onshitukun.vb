@@ -140,7 +140,7 @@ Public Class Onshitukun
 
     Public Class Config
         Inherits Core.ConfigBase
-        Public Const DriverName As String = "温湿くん"
+        Public Const DriverName As String = Onshitukun.DriverNameC
         Public Const DefaultXmlFileName As String = "Onshitukun.xml"
 
         Public ComPort As String = "COM1"

@@ -166,7 +166,7 @@ Public Class Client
         Dim qd As String = CreateQueryString(nvc)
         ' UploadData posts by default. The response is not read, but an error status still throws
         ' WebException.
-        Dim retDat() As Byte = wc.UploadData(request_url, Encoding.UTF8.GetBytes(qd))
+        wc.UploadData(request_url, Encoding.UTF8.GetBytes(qd))
     End Sub
 
     Public Function HomeTimeline(ByVal count As Integer) As TweetDefine()

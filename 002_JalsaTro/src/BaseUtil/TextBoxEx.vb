@@ -120,8 +120,7 @@ Public Class TextBoxEx
                 Me.Text = Me.tranceNumericFormat(Me.Text)
 
             Case TextModeEnum.Normal
-                Dim strTemp As String = Me.Text
-                Me.Text = Format(strTemp, Me.m_strFormat)
+                Me.Text = Format(Me.Text, Me.m_strFormat)
         End Select
 
     End Sub

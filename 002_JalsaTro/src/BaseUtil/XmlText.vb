@@ -46,7 +46,7 @@ Public Class XmlText
             Stream.Seek(0, SeekOrigin.Begin)
             ' T must be the type that was serialized; callers cast the returned Object.
             Dim xs As New XmlSerializer(T)
-            Dim obj As Object = T
+            Dim obj As Object
             Dim settings As New XmlReaderSettings
             ' A document carrying a DOCTYPE throws instead of being parsed, and no external
             ' resource is resolved.
