@@ -167,7 +167,8 @@ Option Explicit On
         If Me.Enabled = False Then Return
         ' As with a standard button, the parent form takes the button's DialogResult; a modal form
         ' closes with it.
-        If Me.FindForm() IsNot Nothing Then Me.FindForm().DialogResult = Me.DialogResult
+        Dim form As Form = Me.FindForm()
+        If form IsNot Nothing Then form.DialogResult = Me.DialogResult
         'クリックイベントを発生させる
         RaiseEvent Click()
 
