@@ -20,7 +20,7 @@ Public Class MultiMouseTests
 
     ''' <summary>One movement of a stand-in mouse, then the form's messages until done says so.</summary>
     Private Sub Move(device As String, x As Integer, y As Integer, buttons As Integer, done As Func(Of Boolean))
-        Dim p = Process.Start(New ProcessStartInfo("python3", String.Join(" ", Path.Combine(RepoDir, "stubs", "mouse.py"), device, x, y, 0, buttons)) With {.UseShellExecute = False})
+        Dim p = StartStub("mouse.py", device, CStr(x), CStr(y), "0", CStr(buttons)).Process
         p.WaitForExit()
         Assert.Equal(0, p.ExitCode)
         Dim until = Now.AddSeconds(30)
